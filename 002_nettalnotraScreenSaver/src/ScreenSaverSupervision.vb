@@ -208,6 +208,17 @@ Partial Public Class ScreenSaverSupervision
         TargetForm.Close()
     End Sub
     ''' <summary>
+    ''' 最初の移動は位置の記録のみ、以降マージンを超えて動いたら閉じる
+    ''' </summary>
+    Protected Sub handleControl_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If blnMouseMoveFirst Then
+            pointMouse = Cursor.Position
+            blnMouseMoveFirst = False
+        ElseIf Math.Abs(Cursor.Position.X - pointMouse.X) > intMouseMoveLatitude OrElse Math.Abs(Cursor.Position.Y - pointMouse.Y) > intMouseMoveLatitude Then
+            TargetForm.Close()
+        End If
+    End Sub
+    ''' <summary>
     ''' Any key closes the form, because KeyPreview delivers keys even when a child control has
     ''' focus.
     ''' </summary>
