@@ -17,7 +17,8 @@ int main(int argc, char **argv)
 
     ID3DBlob *code = NULL, *errors = NULL;
     HRESULT hr = D3DCompile(source, size, argv[1], NULL, NULL, "main", "ps_2_0", 0, 0, &code, &errors);
-    if (errors) fprintf(stderr, "%s\n", (char *)errors->lpVtbl->GetBufferPointer(errors));
+    /* エラーの文字列は 0 で終わるとは限らないので、長さを渡す */
+    if (errors) fprintf(stderr, "%.*s\n", (int)errors->lpVtbl->GetBufferSize(errors), (char *)errors->lpVtbl->GetBufferPointer(errors));
     if (FAILED(hr)) return 1;
 
     FILE *out = fopen(argv[2], "wb");
