@@ -98,7 +98,9 @@ Public Class MainControl
     End Sub
 
     Public Sub SetImage(bitmapGdi As System.Drawing.Bitmap)
-        backgroundImage = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(bitmapGdi.GetHbitmap(System.Drawing.Color.Transparent), IntPtr.Zero, New Int32Rect(0, 0, bitmapGdi.Width, bitmapGdi.Height), Nothing)
+        Dim hBitmap = bitmapGdi.GetHbitmap(System.Drawing.Color.Transparent)
+        backgroundImage = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(hBitmap, IntPtr.Zero, New Int32Rect(0, 0, bitmapGdi.Width, bitmapGdi.Height), Nothing)
+        ScreenCapture.DeleteObject(hBitmap)
     End Sub
 
     Public Sub SetSize(width As Integer, height As Integer)

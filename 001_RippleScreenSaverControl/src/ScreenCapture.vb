@@ -5,15 +5,21 @@ Imports System.Drawing
 Imports System.Windows.Media.Imaging
 
 Public Class ScreenCapture
+    Friend Declare Function DeleteObject Lib "gdi32" (ByVal hObject As IntPtr) As Integer
 
     Public Shared Function GetScreenCapture() As BitmapSource
         Dim box = System.Windows.Forms.Screen.PrimaryScreen.Bounds
-        Dim bitmap = New Bitmap(box.Width, System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height)
-        Using g = Graphics.FromImage(bitmap)
-            g.CopyFromScreen(New Point(0, 0), New Point(0, 0), bitmap.Size)
-            g.Dispose()
-        End Using
+        Using bitmap = New Bitmap(box.Width, System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height)
+            Using g = Graphics.FromImage(bitmap)
+                g.CopyFromScreen(New Point(0, 0), New Point(0, 0), bitmap.Size)
+                g.Dispose()
+            End Using
 
-        Return System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(bitmap.GetHbitmap(System.Drawing.Color.Transparent), IntPtr.Zero, New System.Windows.Int32Rect(0, 0, bitmap.Width, bitmap.Height), Nothing)
+            ' The BitmapSource holds its own copy, so the HBITMAP is deleted after the conversion.
+            Dim hBitmap = bitmap.GetHbitmap(System.Drawing.Color.Transparent)
+            Dim source = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(hBitmap, IntPtr.Zero, New System.Windows.Int32Rect(0, 0, bitmap.Width, bitmap.Height), Nothing)
+            DeleteObject(hBitmap)
+            Return source
+        End Using
     End Function
 End Class

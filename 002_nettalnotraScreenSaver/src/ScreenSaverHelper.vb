@@ -25,7 +25,10 @@ Public NotInheritable Class ScreenSaverHelper
 
                     ' The output takes the XP resource's size, so every image type gives the same
                     ' dimensions.
-                    Dim pre As New Bitmap(My.Resources.PreviewXPBlue.Width, My.Resources.PreviewXPBlue.Height)
+                    Dim pre As Bitmap
+                    Using xpBlue As Bitmap = My.Resources.PreviewXPBlue
+                        pre = New Bitmap(xpBlue.Width, xpBlue.Height)
+                    End Using
                     Using g As Graphics = Graphics.FromImage(pre)
                         ' The whole capture is stretched into that size without keeping its aspect
                         ' ratio.

@@ -15,10 +15,14 @@ Public Class MainForm
 
         If e.ForPreview Then
             ripple.SmallPreviewMode = True
-            ripple.SetImage(ScreenSaverHelper.GetPreviewBackscreen(PreviewBackscreenImageType.PrimaryScreenCapture))
+            Using preview = ScreenSaverHelper.GetPreviewBackscreen(PreviewBackscreenImageType.PrimaryScreenCapture)
+                ripple.SetImage(preview)
+            End Using
             ripple.SetSize(Me.ClientSize.Width, Me.ClientSize.Height)
         Else
-            ripple.SetImage(ScreenCapture.GetPicture())
+            Using picture = ScreenCapture.GetPicture()
+                ripple.SetImage(picture)
+            End Using
         End If
 
         ' 絵の上での入力でも閉じるようにホストにもハンドラを付ける

@@ -47,14 +47,17 @@ Public Class ScreenCapture
         ' Created from the screen DC, since a new memory DC holds only a 1x1 monochrome bitmap.
         hBmp = CreateCompatibleBitmap(hScreen, nWidth, nHeight)
         hBmpOld = SelectObject(hDC, hBmp)
-        BitBlt(hDC, 0, 0, nWidth, nHeight, hScreen, 0, 0, SRCCOPY)
+        BitBlt(hDC, 0, 0, nWidth, nHeight, hScreen, screenSpan.X, screenSpan.Y, SRCCOPY)
         ' Restoring the old bitmap frees hBmp from the DC before both DCs are deleted.
         hBmp = SelectObject(hDC, hBmpOld)
         DeleteDC(hScreen)
         DeleteDC(hDC)
 
         ' FromHbitmap copies the pixels, so the GDI bitmap can be deleted right after.
-        Dim image As Bitmap = New Bitmap(System.Drawing.Image.FromHbitmap(hBmp))
+        Dim image As Bitmap
+        Using captured As Image = System.Drawing.Image.FromHbitmap(hBmp)
+            image = New Bitmap(captured)
+        End Using
         DeleteObject(hBmp)
 
         Return image
