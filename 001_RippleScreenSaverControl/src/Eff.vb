@@ -17,30 +17,30 @@ Public Class Eff
     ' and sets the corresponding shader constant by using the delegate
     ' function ShaderEffect.PixelShaderConstantCallback on the
     ' PropertyChangeCallback.
-    Public Shared ReadOnly Para1Property As DependencyProperty = _
+    Public Shared ReadOnly CenterXProperty As DependencyProperty = _
         DependencyProperty.Register("CenterX", GetType(Double), GetType(Eff), New PropertyMetadata(0.5, PixelShaderConstantCallback(0)))
 
     ''' <summary>
     ''' The registers run CenterX 0, CenterY 1, Time 2, Speed 3, Intensity 4 and Lighting 5; the
     ''' shader reads its constants by these indices, so renumbering any of them breaks the mapping.
     ''' </summary>
-    Public Shared ReadOnly Para2Property As DependencyProperty = _
+    Public Shared ReadOnly CenterYProperty As DependencyProperty = _
         DependencyProperty.Register("CenterY", GetType(Double), GetType(Eff), New PropertyMetadata(0.5, PixelShaderConstantCallback(1)))
 
-    Public Shared ReadOnly Para3Property As DependencyProperty = _
+    Public Shared ReadOnly TimeProperty As DependencyProperty = _
      DependencyProperty.Register("Time", GetType(Double), GetType(Eff), New PropertyMetadata(0.0, PixelShaderConstantCallback(2)))
 
     ''' <summary>
     ''' These defaults apply until the engine first writes a value: Speed 15, Intensity 0.07,
     ''' Lighting 2, and a centre of 0.5, 0.5.
     ''' </summary>
-    Public Shared ReadOnly Para4Property As DependencyProperty = _
+    Public Shared ReadOnly SpeedProperty As DependencyProperty = _
         DependencyProperty.Register("Speed", GetType(Double), GetType(Eff), New PropertyMetadata(15.0, PixelShaderConstantCallback(3)))
 
-    Public Shared ReadOnly Para5Property As DependencyProperty = _
+    Public Shared ReadOnly IntensityProperty As DependencyProperty = _
         DependencyProperty.Register("Intensity", GetType(Double), GetType(Eff), New PropertyMetadata(0.07, PixelShaderConstantCallback(4)))
 
-    Public Shared ReadOnly Para6Property As DependencyProperty = _
+    Public Shared ReadOnly LightingProperty As DependencyProperty = _
         DependencyProperty.Register("Lighting", GetType(Double), GetType(Eff), New PropertyMetadata(2.0, PixelShaderConstantCallback(5)))
 
 
@@ -59,12 +59,12 @@ Public Class Eff
         ' is necessary to ensure the PixelShader object is initialized with
         ' the same values as the corresponding DependencyProperty values.
         UpdateShaderValue(InputProperty)
-        UpdateShaderValue(Para1Property)
-        UpdateShaderValue(Para2Property)
-        UpdateShaderValue(Para3Property)
-        UpdateShaderValue(Para4Property)
-        UpdateShaderValue(Para5Property)
-        UpdateShaderValue(Para6Property)
+        UpdateShaderValue(CenterXProperty)
+        UpdateShaderValue(CenterYProperty)
+        UpdateShaderValue(TimeProperty)
+        UpdateShaderValue(SpeedProperty)
+        UpdateShaderValue(IntensityProperty)
+        UpdateShaderValue(LightingProperty)
     End Sub
 
     ' Brush value which will be passed to shader register named "Input".
@@ -83,57 +83,57 @@ Public Class Eff
     ''' </summary>
     Public Property CenterX As Double
         Get
-            Return CSng(MyBase.GetValue(Para1Property))
+            Return CSng(MyBase.GetValue(CenterXProperty))
         End Get
         Set(value As Double)
             ' SetValue fires the registered callback, which copies the value into constant
             ' register 0 for the next render.
-            MyBase.SetValue(Para1Property, value)
+            MyBase.SetValue(CenterXProperty, value)
         End Set
     End Property
 
     Public Property CenterY As Double
         Get
-            Return CSng(MyBase.GetValue(Para2Property))
+            Return CSng(MyBase.GetValue(CenterYProperty))
         End Get
         Set(value As Double)
-            MyBase.SetValue(Para2Property, value)
+            MyBase.SetValue(CenterYProperty, value)
         End Set
     End Property
 
     Public Property Time As Double
         Get
-            Return CSng(MyBase.GetValue(Para3Property))
+            Return CSng(MyBase.GetValue(TimeProperty))
         End Get
         Set(value As Double)
-            MyBase.SetValue(Para3Property, value)
+            MyBase.SetValue(TimeProperty, value)
         End Set
     End Property
 
     Public Property Speed As Double
         Get
-            Return CSng(MyBase.GetValue(Para4Property))
+            Return CSng(MyBase.GetValue(SpeedProperty))
         End Get
         Set(value As Double)
-            MyBase.SetValue(Para4Property, value)
+            MyBase.SetValue(SpeedProperty, value)
         End Set
     End Property
 
     Public Property Intensity As Double
         Get
-            Return CSng(MyBase.GetValue(Para5Property))
+            Return CSng(MyBase.GetValue(IntensityProperty))
         End Get
         Set(value As Double)
-            MyBase.SetValue(Para5Property, value)
+            MyBase.SetValue(IntensityProperty, value)
         End Set
     End Property
 
     Public Property Lighting As Double
         Get
-            Return CSng(MyBase.GetValue(Para6Property))
+            Return CSng(MyBase.GetValue(LightingProperty))
         End Get
         Set(value As Double)
-            MyBase.SetValue(Para6Property, value)
+            MyBase.SetValue(LightingProperty, value)
         End Set
     End Property
 
