@@ -42,7 +42,7 @@ Public Class EffectRainRipple
         Apply()
     End Sub
 
-    Private Sub EffectEndlessRipple_Tick() Handles Me.Tick
+    Private Sub EffectRainRipple_Tick() Handles Me.Tick
         ' In small preview the random part of the strength is multiplied by 20, so the strength
         ' can reach 0.405 instead of 0.025.
         Dim c As Single = If(SmallPreviewMode, 20, 1)
