@@ -10,7 +10,7 @@ Imports System.Windows.Threading
 
 Public Class MainControl
     Dim backgroundImage As ImageSource
-    Dim eeng As EffectPlayEngineAbst
+    Dim effectEngine As EffectPlayEngineAbst
     Dim resizeWidth As Integer = 0
     Dim resizeHeight As Integer = 0
     Public Property Mode As Integer = 0
@@ -75,11 +75,11 @@ Public Class MainControl
         ' Mode 1 selects the wandering swell, and any other value selects rain.
         Select Case Mode
             Case 1
-                eeng = New EffectEndlessRipple(1 - (gridSize - Image1.Source.Width) / gridSize, 1 - (gridSize - Image1.Source.Height) / gridSize)
+                effectEngine = New EffectEndlessRipple(1 - (gridSize - Image1.Source.Width) / gridSize, 1 - (gridSize - Image1.Source.Height) / gridSize)
             Case Else
-                eeng = New EffectRainRipple(1 - (gridSize - Image1.Source.Width) / gridSize, 1 - (gridSize - Image1.Source.Height) / gridSize)
+                effectEngine = New EffectRainRipple(1 - (gridSize - Image1.Source.Width) / gridSize, 1 - (gridSize - Image1.Source.Height) / gridSize)
         End Select
-        eeng.SmallPreviewMode = SmallPreviewMode
+        effectEngine.SmallPreviewMode = SmallPreviewMode
 
 
     End Sub
@@ -112,10 +112,10 @@ Public Class MainControl
 
         LoadImageAndEffect()
 
-        Grid1.Effect = eeng.EffectObj
-        Border1.Effect = eeng.EffectObjEx1
-        Border2.Effect = eeng.EffectObjEx2
-        eeng.Start()
+        Grid1.Effect = effectEngine.EffectObj
+        Border1.Effect = effectEngine.EffectObjEx1
+        Border2.Effect = effectEngine.EffectObjEx2
+        effectEngine.Start()
     End Sub
 
 End Class
