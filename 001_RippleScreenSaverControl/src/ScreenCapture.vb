@@ -9,10 +9,9 @@ Public Class ScreenCapture
 
     Public Shared Function GetScreenCapture() As BitmapSource
         Dim box = System.Windows.Forms.Screen.PrimaryScreen.Bounds
-        Using bitmap = New Bitmap(box.Width, System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height)
+        Using bitmap = New Bitmap(box.Width, box.Height)
             Using g = Graphics.FromImage(bitmap)
                 g.CopyFromScreen(New Point(0, 0), New Point(0, 0), bitmap.Size)
-                g.Dispose()
             End Using
 
             ' The BitmapSource holds its own copy, so the HBITMAP is deleted after the conversion.
