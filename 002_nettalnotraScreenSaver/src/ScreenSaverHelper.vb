@@ -63,7 +63,7 @@ Public NotInheritable Class ScreenSaverHelper
     ''' </summary>
     ''' <remarks>
     ''' </remarks>
-    Friend Shared Function checkCommadOption() As ScreenSaverCommandOption
+    Friend Shared Function checkCommandOption() As ScreenSaverCommandOption
 
         Dim scrscmdopt As New ScreenSaverCommandOption '初期値
         Dim currentArgsFlgP As Boolean '直前の引数（引数）は /p かどうかのフラグ
@@ -78,7 +78,7 @@ Public NotInheritable Class ScreenSaverHelper
                 Try
                     ' The handle must parse as an Integer, and on failure preview mode is cleared
                     ' and the handle stays zero.
-                    scrscmdopt.PreviewParentHandle = CType(CStr(currentArgs), Integer) 'ハンドルを渡す
+                    scrscmdopt.PreviewParentHandle = CType(currentArgs, Integer) 'ハンドルを渡す
                 Catch ex As Exception
                     scrscmdopt.ForPreview = False
                 End Try

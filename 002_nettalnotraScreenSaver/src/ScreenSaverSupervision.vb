@@ -111,7 +111,7 @@ Partial Public Class ScreenSaverSupervision
         TargetForm.Hide()
 
         ' Settings mode wins over preview, and preview wins over full screen.
-        Dim Scrscmdopt As ScreenSaverCommandOption = ScreenSaverHelper.checkCommadOption
+        Dim Scrscmdopt As ScreenSaverCommandOption = ScreenSaverHelper.checkCommandOption
 
         '起動オプションの評価
         If Scrscmdopt.ForOption Then

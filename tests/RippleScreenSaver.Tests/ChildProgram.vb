@@ -1,12 +1,12 @@
 Imports net.talnotra.ScreenSaver
 
 ' テストが子プロセスとして起動する入口 (コマンドラインを読む処理は自分の引数しか見ないため)
-'   option 引数... : checkCommadOption の結果を書く
+'   option 引数... : checkCommandOption の結果を書く
 '   saver 引数...  : 普通の Form を、main 引数... : 003 の MainForm を動かし、1 秒後に見えているフォームを書いて閉じる
 Module ChildProgram
     Sub Main(args As String())
         If args(0) = "option" Then
-            Dim opt = ScreenSaverHelper.checkCommadOption()
+            Dim opt = ScreenSaverHelper.checkCommandOption()
             Console.WriteLine(opt.ForOption & ";" & opt.ForPreview & ";" & opt.PreviewParentHandle.ToInt32())
             Return
         End If
