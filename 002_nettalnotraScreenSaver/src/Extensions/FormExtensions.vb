@@ -70,7 +70,7 @@ Public Module FormExtensions
         If this Is Nothing Then Throw New System.ArgumentNullException("this")
         ' ---プレビューしているウィンドウの取得
         Dim rectPreviewWindow As New NativeMethods.RECT
-        Dim intWinows As Integer
+        Dim intWindowStyle As Integer
 
         NativeMethods.GetWindowRect(intptrPreview, rectPreviewWindow)
 
@@ -79,10 +79,10 @@ Public Module FormExtensions
         ' Once reparented, the location is relative to the preview pane, so it starts at the
         ' pane's top-left.
         this.Location = New Point(0, 0)
-        intWinows = NativeMethods.GetWindowLong(this.Handle, NativeMethods.GWL_STYLE)
+        intWindowStyle = NativeMethods.GetWindowLong(this.Handle, NativeMethods.GWL_STYLE)
         ' OR keeps the existing style bits and adds WS_CHILD before SetParent makes the window a
         ' child of the pane.
-        NativeMethods.SetWindowLong(this.Handle, NativeMethods.GWL_STYLE, intWinows Or NativeMethods.WS_CHILD)
+        NativeMethods.SetWindowLong(this.Handle, NativeMethods.GWL_STYLE, intWindowStyle Or NativeMethods.WS_CHILD)
         NativeMethods.SetParent(this.Handle, intptrPreview)
     End Sub
 
