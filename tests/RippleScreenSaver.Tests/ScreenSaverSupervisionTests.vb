@@ -5,7 +5,7 @@ Public Class ScreenSaverSupervisionTests
     ' 入力イベントを起こせる Form
     Private Class InputForm
         Inherits Form
-        Public Property Closed As Boolean
+        Public Property WasClosed As Boolean
         Public Sub SendMouseMove(x As Integer, y As Integer)
             Cursor.Position = New Point(x, y)
             OnMouseMove(New MouseEventArgs(MouseButtons.None, 0, 0, 0, 0))
@@ -17,7 +17,7 @@ Public Class ScreenSaverSupervisionTests
             OnKeyDown(New KeyEventArgs(Keys.A))
         End Sub
         Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
-            Closed = True
+            WasClosed = True
             MyBase.OnFormClosed(e)
         End Sub
     End Class
@@ -53,9 +53,9 @@ Public Class ScreenSaverSupervisionTests
         Dim form = Supervision.StartFullScreen()
         form.SendMouseMove(100, 100)
         form.SendMouseMove(110, 90)
-        Assert.IsFalse(form.Closed)
+        Assert.IsFalse(form.WasClosed)
         form.SendMouseMove(100, 111)
-        Assert.IsTrue(form.Closed)
+        Assert.IsTrue(form.WasClosed)
     End Sub
 
     <Test>
@@ -64,8 +64,8 @@ Public Class ScreenSaverSupervisionTests
         clicked.SendClick()
         Dim keyed = Supervision.StartFullScreen()
         keyed.SendKey()
-        Assert.IsTrue(clicked.Closed)
-        Assert.IsTrue(keyed.Closed)
+        Assert.IsTrue(clicked.WasClosed)
+        Assert.IsTrue(keyed.WasClosed)
     End Sub
 
     <Test>
