@@ -32,7 +32,6 @@ Public Class ScreenCapture
         Next
 
         Dim hScreen As IntPtr
-        Dim hDC As IntPtr
         Dim hMemDC As IntPtr
         Dim hBmp As IntPtr
         Dim hBmpOld As IntPtr
@@ -41,17 +40,17 @@ Public Class ScreenCapture
 
 
         hScreen = CreateDC("DISPLAY", "", "", "")
-        hDC = CreateCompatibleDC(hScreen)
+        hMemDC = CreateCompatibleDC(hScreen)
         nWidth = screenSpan.Width
         nHeight = screenSpan.Height
         ' Created from the screen DC, since a new memory DC holds only a 1x1 monochrome bitmap.
         hBmp = CreateCompatibleBitmap(hScreen, nWidth, nHeight)
-        hBmpOld = SelectObject(hDC, hBmp)
-        BitBlt(hDC, 0, 0, nWidth, nHeight, hScreen, screenSpan.X, screenSpan.Y, SRCCOPY)
+        hBmpOld = SelectObject(hMemDC, hBmp)
+        BitBlt(hMemDC, 0, 0, nWidth, nHeight, hScreen, screenSpan.X, screenSpan.Y, SRCCOPY)
         ' Restoring the old bitmap frees hBmp from the DC before both DCs are deleted.
-        hBmp = SelectObject(hDC, hBmpOld)
+        hBmp = SelectObject(hMemDC, hBmpOld)
         DeleteDC(hScreen)
-        DeleteDC(hDC)
+        DeleteDC(hMemDC)
 
         ' FromHbitmap copies the pixels, so the GDI bitmap can be deleted right after.
         Dim image As Bitmap
