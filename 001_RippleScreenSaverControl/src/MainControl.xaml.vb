@@ -98,9 +98,7 @@ Public Class MainControl
     End Sub
 
     Public Sub SetImage(bitmapGdi As System.Drawing.Bitmap)
-        Dim hBitmap = bitmapGdi.GetHbitmap(System.Drawing.Color.Transparent)
-        backgroundImage = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(hBitmap, IntPtr.Zero, New Int32Rect(0, 0, bitmapGdi.Width, bitmapGdi.Height), Nothing)
-        ScreenCapture.DeleteObject(hBitmap)
+        backgroundImage = ScreenCapture.ToBitmapSource(bitmapGdi)
     End Sub
 
     Public Sub SetSize(width As Integer, height As Integer)

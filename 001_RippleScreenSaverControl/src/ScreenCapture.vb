@@ -5,7 +5,7 @@ Imports System.Drawing
 Imports System.Windows.Media.Imaging
 
 Public Class ScreenCapture
-    Friend Declare Function DeleteObject Lib "gdi32" (ByVal hObject As IntPtr) As Integer
+    Private Declare Function DeleteObject Lib "gdi32" (ByVal hObject As IntPtr) As Integer
 
     Public Shared Function GetScreenCapture() As BitmapSource
         Dim box = System.Windows.Forms.Screen.PrimaryScreen.Bounds
@@ -14,11 +14,15 @@ Public Class ScreenCapture
                 g.CopyFromScreen(New Point(0, 0), New Point(0, 0), bitmap.Size)
             End Using
 
-            ' The BitmapSource holds its own copy, so the HBITMAP is deleted after the conversion.
-            Dim hBitmap = bitmap.GetHbitmap(System.Drawing.Color.Transparent)
-            Dim source = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(hBitmap, IntPtr.Zero, New System.Windows.Int32Rect(0, 0, bitmap.Width, bitmap.Height), Nothing)
-            DeleteObject(hBitmap)
-            Return source
+            Return ToBitmapSource(bitmap)
         End Using
+    End Function
+
+    ' The BitmapSource holds its own copy, so the HBITMAP is deleted after the conversion.
+    Friend Shared Function ToBitmapSource(bitmap As Bitmap) As BitmapSource
+        Dim hBitmap = bitmap.GetHbitmap(System.Drawing.Color.Transparent)
+        Dim source = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(hBitmap, IntPtr.Zero, New System.Windows.Int32Rect(0, 0, bitmap.Width, bitmap.Height), Nothing)
+        DeleteObject(hBitmap)
+        Return source
     End Function
 End Class
